@@ -1,0 +1,375 @@
+Public Class DSFTP
+
+        Public objFTP As DEVSOLUTIONSFTPLib.DSFTPClass
+        Public connectFlag As Boolean
+        Public strFTPCurDir As String
+        Public strLocalPath As String
+
+	<STAThread()>  Shared Sub Main()
+		System.Windows.Forms.Application.Run(New DSFTP())
+	End Sub
+
+	Public Sub New()
+		MyBase.New
+
+		'This call is required by the Windows Form Designer.
+		InitializeComponent
+	End Sub
+
+    Private Sub DSFTP_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.objFTP = New DEVSOLUTIONSFTPLib.DSFTPClass
+        Dim intUnLockStatus As Integer
+        intUnLockStatus = Me.objFTP.UnlockKey("YOUR-LICENSE-KEY")
+        ' Any nonzero unlock status closes the application before login is possible.
+        If intUnLockStatus <> 0 Then
+            MessageBox.Show("Registration key is expired or Invalid", "DevSolutions FTP")
+            Application.Exit()
+        End If
+    End Sub
+
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        Dim intReturn As Integer
+        Dim answer As Integer
+        Me.Cursor = Cursors.WaitCursor
+
+        Me.strLocalPath = txtLocalPath.Text
+
+        ' disconnect from server if already open.
+        If Me.connectFlag = True Then
+            answer = MessageBox.Show("Connection with the server already opened. Do you want to disconnect?", "RaltaNexFTP Demo", _
+                                     MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            ' Yes logs out and returns without logging in again. No falls through and logs in
+            ' again on the open connection.
+            If answer = System.Windows.Forms.DialogResult.Yes Then
+                Me.objFTP.Logout()
+                Me.TextLog.SelectionColor = Color.Green
+                Me.TextLog.AppendText("Logout successfully" & vbCrLf)
+                Me.connectFlag = False
+                Exit Sub
+            End If
+        End If
+
+        Try
+            If (Me.chkSecureFTP.Checked = True) Then
+                ' This is only ever set, never cleared, so once enabled it stays on for later
+                ' logins in this run.
+                Me.objFTP.SecureFTP = 1
+            End If
+
+            intReturn = Me.objFTP.Login(Me.txtHost.Text, Me.txtUserName.Text, Me.txtPassword.Text)
+            If intReturn = 0 Then
+
+                MessageBox.Show("Connected successfuly")
+                Me.TextLog.SelectionColor = Color.Green
+                Me.TextLog.AppendText("Connected successfuly" & vbCrLf)
+                Me.Button1.Enabled = False
+                ' The SSL choice is locked while connected. The Exit button re-enables it.
+                Me.chkSecureFTP.Enabled = False
+                Me.connectFlag = True
+            Else
+                MessageBox.Show("Error in login : Error code " & intReturn.ToString)
+                Exit Sub
+            End If
+
+        Catch ex As Exception
+            MessageBox.Show("Error  : " & ex.Message)
+            Exit Sub
+        End Try
+
+        ' The first listing uses whatever strFTPCurDir holds after this call.
+        intReturn = Me.objFTP.PresentDirectory(Me.strFTPCurDir)
+        Me.TextLog.SelectionColor = Color.Green
+        Me.TextLog.AppendText("Current working directory " & Me.strFTPCurDir & vbCrLf)
+        RefreshRemoteList(Me.strFTPCurDir)
+        Me.Cursor = Cursors.Default
+
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the server list for strDir. A ".." row always comes first, so the parent entry
+    ''' exists even when listing fails. strFTPCurDir is set only after a successful listing.
+    ''' </summary>
+    Private Sub RefreshRemoteList(ByVal strDir As String)
+
+        Dim intIcon As Integer = 0
+        Dim strLine As String
+        Dim intSize As Integer
+        Dim item As String
+        Dim itemAttribute As Object = " "
+        Dim intReturn As Integer
+        Dim count As Integer
+
+        Dim tempLine As String
+        Dim holdPoint, holdPoint1, subItems, flag As Integer
+
+        Dim strFileType As String
+        Dim strPermission As String
+        Dim strSize As String
+        Dim strDate As String
+        Dim strFileName As String
+
+        Dim arrDir As System.Collections.Specialized.StringCollection
+        Dim arrFiles As System.Collections.Specialized.StringCollection
+        Dim arrPermission As System.Collections.Specialized.StringCollection
+        Dim arrSize As System.Collections.Specialized.StringCollection
+        Dim arrDate As System.Collections.Specialized.StringCollection
+
+        flag = 0
+        subItems = 0
+        ' When the listing style flag comes back 0, SITE DIRSTYLE is sent first, because the
+        ' parser below only reads ls -l lines.
+        count = Me.objFTP.DirectoryListingStyle(flag)
+        If flag = 0 Then
+            count = Me.objFTP.ExecuteCommand("SITE DIRSTYLE\r\n")
+        End If
+
+        intReturn = 0
+        intReturn = Me.objFTP.DirectoryInfo(strDir, "C:\hello123.txt", itemAttribute)
+
+        Me.TextLog.SelectionColor = Color.Blue
+        Me.TextLog.AppendText("Listing file/folder list ....." & vbCrLf)
+
+        Me.ListViewServer.BeginUpdate()
+        Me.ListViewServer.Items.Clear()
+        Me.ListViewServer.FullRowSelect = True
+        Dim li As ListViewItem = New ListViewItem("..")
+        Me.ListViewServer.Items.Add(li)
+        Me.ListViewServer.Columns.Clear()
+        Me.ListViewServer.Columns.Add("Remote Folder", 120, HorizontalAlignment.Left)
+        Me.ListViewServer.Columns.Add("Size", 60, HorizontalAlignment.Right)
+        Me.ListViewServer.Columns.Add("Date", 100, HorizontalAlignment.Right)
+        Me.ListViewServer.Columns.Add("Permissions", 100, HorizontalAlignment.Left)
+        ' On a nonzero return the list keeps only the ".." row, and strFTPCurDir is left
+        ' unchanged.
+        If intReturn <> 0 Then
+            Exit Sub
+        End If
+
+        strFileType = ""
+        strPermission = ""
+        strSize = ""
+        strDate = ""
+        strFileName = ""
+        item = ""
+
+        ' Assume ls is "ls -l" format.
+        arrDir = New System.Collections.Specialized.StringCollection
+        arrFiles = New System.Collections.Specialized.StringCollection
+        arrPermission = New System.Collections.Specialized.StringCollection
+        arrSize = New System.Collections.Specialized.StringCollection
+        arrDate = New System.Collections.Specialized.StringCollection
+        tempLine = Convert.ToString(itemAttribute)
+        If tempLine <> "" Then
+            If tempLine.StartsWith("total") Then
+                tempLine = tempLine.Remove(0, tempLine.IndexOf(vbCrLf) + 1)
+            End If
+
+            holdPoint = tempLine.IndexOf(vbCrLf)
+            While holdPoint <> -1
+                strLine = tempLine.Substring(0, holdPoint)
+
+                ' The first 10 characters are the type and permission bits. The character at index
+                ' 0 decides between folder and file.
+                strFileType = strLine.Substring(0, 10)
+                strLine = strLine.Substring(12) ' Skip 1st and 11th.
+                strLine = strLine.Trim()
+
+                ' Number
+                holdPoint1 = strLine.IndexOf(" ")
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                ' user id
+                holdPoint1 = strLine.IndexOf(" ")
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                ' Group
+                holdPoint1 = strLine.IndexOf(" ")
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                'Size
+                holdPoint1 = strLine.IndexOf(" ")
+                strSize = strLine.Substring(0, holdPoint1)
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                ' Date.
+                holdPoint1 = strLine.IndexOf(" ")
+                strDate = strLine.Substring(0, holdPoint1)
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                holdPoint1 = strLine.IndexOf(" ")
+                strPermission = strLine.Substring(0, holdPoint1)
+                strLine = strLine.Substring(holdPoint1 + 1)
+                strLine = strLine.Trim()
+
+                holdPoint1 = strLine.IndexOf(" ")
+                If holdPoint1 = -1 Then
+                    strFileName = strLine
+                    strLine = ""
+                Else
+                    strFileName = strLine.Substring(0, holdPoint1)
+                    strLine = strLine.Substring(holdPoint1 + 1)
+                    strLine = strLine.Trim()
+                End If
+
+                item = strLine
+
+                ' Folder rows are held back and added after every file row, so folders always list
+                ' below files. The five collections are filled together and must stay the same
+                ' length, because the loop below reads them by one shared index.
+                If CType(strFileType.Chars(0), String) = "d" Then
+                    arrDir.Add(item)
+                    arrFiles.Add(strDate)
+                    arrSize.Add(strPermission)
+                    arrPermission.Add(strFileName)
+                    arrDate.Add(strFileType)
+                Else
+                    ' Example: "-rw-r--r--   1 user group   1234 Jan 10 12:00 a.txt" gives the row
+                    ' a.txt | 1234 | Jan/10 12:00 | -rw-r--r--. strPermission ends up holding the
+                    ' day and strFileName the time or year. item keeps the whole rest of the line,
+                    ' so names with spaces survive.
+                    Me.ListViewServer.Items.Add(New ListViewItem(New String() {item, strSize, strDate & "/" & strPermission & " " & strFileName, strFileType, Nothing}, intIcon))
+                    subItems = subItems + 1
+                End If
+                tempLine = tempLine.Substring(holdPoint + 1)
+                holdPoint = tempLine.IndexOf(vbCrLf)
+            End While
+
+
+            ' Code only reaches this loop when intReturn is 0, so it also serves as the index,
+            ' starting at 0.
+            While intReturn < arrDir.Count
+                Me.ListViewServer.Items.Add(New ListViewItem(New String() {arrDir(intReturn).ToString, "", arrFiles(intReturn) & "/" & arrSize(intReturn) & " " & arrPermission(intReturn), arrDate(intReturn), Nothing}, intIcon))
+                subItems = subItems + 1
+                intReturn = intReturn + 1
+            End While
+        End If
+
+        Me.ListViewServer.EndUpdate()
+        Me.strFTPCurDir = strDir
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+
+    End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Dim strFileName As String
+        Dim intReturn As Integer
+
+        If Me.ListViewServer.SelectedItems.Count > 0 Then
+            strFileName = Me.ListViewServer.SelectedItems(0).Text
+            ' This rejects Nothing, "." and "..", plus any character Windows forbids in a file
+            ' name, including "\" and "/". That keeps the target inside strLocalPath.
+            If Not IsPlainFileName(strFileName) Then
+                AppendStatus(strFileName & " file download failed" & vbCrLf)
+                Exit Sub
+            End If
+            ' strLocalPath is joined to the name without a separator, so it must end in "\", as
+            ' the default "C:\" does.
+            intReturn = Me.objFTP.DownloadFile(Me.strFTPCurDir & "/" & strFileName, Me.strLocalPath & strFileName)
+            If intReturn = 0 Then
+                AppendStatus(strFileName & " file downloaded succesfuly" & vbCrLf)
+            Else
+                AppendStatus(strFileName & " file download failed" & vbCrLf)
+            End If
+        End If
+    End Sub
+
+    Private Function IsPlainFileName(ByVal strName As String) As Boolean
+        If strName Is Nothing OrElse strName = "." OrElse strName = ".." Then
+            Return False
+        End If
+        Return strName.IndexOfAny(System.IO.Path.GetInvalidFileNameChars()) = -1
+    End Function
+
+    ''' <summary>
+    ''' Each entry is written in blue, followed by one extra line break even when strText is empty.
+    ''' The log then scrolls to the end.
+    ''' </summary>
+    Private Sub AppendStatus(ByVal strText As String)
+        Me.TextLog.SelectionColor = Color.Blue
+
+        If strText <> String.Empty Then
+            Me.TextLog.AppendText(strText)
+        End If
+        Me.TextLog.AppendText(vbCrLf)
+        Me.TextLog.SelectionStart = Me.TextLog.TextLength
+        Me.TextLog.ScrollToCaret()
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        Dim strFileName As String
+        Dim intReturn As Integer
+        Dim strFullPth As String
+
+        If Me.ListViewServer.SelectedItems.Count > 0 Then
+            strFileName = Me.ListViewServer.SelectedItems(0).Text
+            ' The separator is skipped only when the first "/" is also the last character, as in
+            ' "/". So "/" and "pub" give "/pub", and "/pub" and "docs" give "/pub/docs".
+            If Me.strFTPCurDir.IndexOf("/") = Me.strFTPCurDir.Length - 1 Then
+                strFullPth = Me.strFTPCurDir & strFileName
+            Else
+                strFullPth = Me.strFTPCurDir & "/" & strFileName
+            End If
+
+            ' A failure here leaves strFTPCurDir and the list unchanged.
+            intReturn = Me.objFTP.CurrentWorkingDir(strFullPth)
+            If intReturn = 0 Then
+                Me.strFTPCurDir = strFullPth
+                RefreshRemoteList(Me.strFTPCurDir)
+                AppendStatus(Me.strFTPCurDir & " current working directory" & vbCrLf)
+            Else
+                AppendStatus(strFileName & " file download failed" & vbCrLf)
+            End If
+        End If
+    End Sub
+
+    'Go to parent directory
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+        Dim intCount As Integer
+        Dim strParentDir As String
+
+        strParentDir = Me.strFTPCurDir
+        ' Example: "/pub/docs" becomes "/pub", "/pub" becomes "/", and a path with no "/" becomes
+        ' "".
+        intCount = strParentDir.LastIndexOf("/")
+        If intCount = 0 Then
+            strParentDir = strParentDir.Substring(0, 1)
+        ElseIf intCount <> -1 Then
+            strParentDir = strParentDir.Substring(0, intCount)
+        Else
+            strParentDir = ""
+        End If
+
+        Me.Cursor = Cursors.AppStarting
+        AppendStatus("Changing to parent directory" & vbCrLf)
+        ' strFTPCurDir becomes the parent only if this listing succeeds.
+        RefreshRemoteList(strParentDir)
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If MessageBox.Show("Do you want to disconnect and close ?", "DevSolutions FTP Demo", _
+                               MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
+            Me.objFTP.Logout()
+            Me.ListViewServer.Items.Clear()
+            Me.Button1.Enabled = True
+            Me.chkSecureFTP.Enabled = True
+            If Me.connectFlag = True Then
+                MessageBox.Show("Disconnected successfully")
+                Me.connectFlag = False
+
+            End If
+            Application.Exit()
+        End If
+    End Sub
+
+End Class
