@@ -52,10 +52,11 @@ Public Class DSFTP
         End If
 
         Try
+            ' The box's state decides each login: 1 for SSL, 0 for plain FTP.
             If (Me.chkSecureFTP.Checked = True) Then
-                ' This is only ever set, never cleared, so once enabled it stays on for later
-                ' logins in this run.
                 Me.objFTP.SecureFTP = 1
+            Else
+                Me.objFTP.SecureFTP = 0
             End If
 
             intReturn = Me.objFTP.Login(Me.txtHost.Text, Me.txtUserName.Text, Me.txtPassword.Text)
@@ -163,7 +164,7 @@ Public Class DSFTP
         tempLine = Convert.ToString(itemAttribute)
         If tempLine <> "" Then
             If tempLine.StartsWith("total") Then
-                tempLine = tempLine.Remove(0, tempLine.IndexOf(vbCrLf) + 1)
+                tempLine = tempLine.Remove(0, tempLine.IndexOf(vbCrLf) + vbCrLf.Length)
             End If
 
             holdPoint = tempLine.IndexOf(vbCrLf)
@@ -237,7 +238,7 @@ Public Class DSFTP
                     Me.ListViewServer.Items.Add(New ListViewItem(New String() {item, strSize, strDate & "/" & strPermission & " " & strFileName, strFileType, Nothing}, intIcon))
                     subItems = subItems + 1
                 End If
-                tempLine = tempLine.Substring(holdPoint + 1)
+                tempLine = tempLine.Substring(holdPoint + vbCrLf.Length)
                 holdPoint = tempLine.IndexOf(vbCrLf)
             End While
 
