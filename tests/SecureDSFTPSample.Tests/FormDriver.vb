@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' Drives the form as the program joins it, behind the licence check: New DSFTP() with objFTP set
 ' to a new component, as DSFTP_Load does. Each message box that a handler shows is kept and answered.
 Public Class FormDriver
@@ -15,7 +13,7 @@ Public Class FormDriver
 
     ' Runs action; every message box shown meanwhile is kept in Messages and answered.
     Public Sub Answering(ByVal action As Action)
-        Using timer As New Timer With {.Interval = 50}
+        Using timer As New Windows.Forms.Timer With {.Interval = 50}
             AddHandler timer.Tick, AddressOf AnswerBox
             timer.Start()
             action()
@@ -35,6 +33,7 @@ Public Class FormDriver
 
     ' Selects the row named name and calls the menu handler.
     Public Sub RightClick(ByVal name As String, ByVal handler As String)
+        Dim handle As IntPtr = Form.ListViewServer.Handle
         For Each row As ListViewItem In Form.ListViewServer.Items
             row.Selected = (row.Text = name)
         Next

@@ -1,12 +1,8 @@
-Imports System.Diagnostics
-Imports System.Net.Sockets
-Imports System.Text
-
 ' Starts tests/ftpserver.py over a folder of known files and folders, and keeps what it logs.
 Public Class FtpServer
     Implements IDisposable
 
-    Public Shared ReadOnly Stamp As New DateTime(2020, 1, 10, 12, 0, 0, DateTimeKind.Utc)
+    Private Shared ReadOnly Stamp As New DateTime(2020, 1, 10, 12, 0, 0, DateTimeKind.Utc)
     Private ReadOnly server As Process
     Private ReadOnly log As New StringBuilder()
 
@@ -33,7 +29,7 @@ Public Class FtpServer
                 End Using
                 Exit For
             Catch ex As SocketException
-                Threading.Thread.Sleep(100)
+                Thread.Sleep(100)
             End Try
         Next
     End Sub
@@ -44,11 +40,24 @@ Public Class FtpServer
         End SyncLock
     End Sub
 
-    ' Every command the server has received so far, one a line.
-    Public Function Commands() As String
+    ' Where the server's log ends now, to read what it logs after.
+    Public Function Mark() As Integer
         SyncLock log
-            Return log.ToString()
+            Return log.Length
         End SyncLock
+    End Function
+
+    ' What the server logged after mark, once it has logged text there, or after 10 seconds.
+    Public Function LoggedSince(ByVal mark As Integer, ByVal text As String) As String
+        Dim since As String = ""
+        For attempt As Integer = 1 To 100
+            SyncLock log
+                since = log.ToString(mark, log.Length - mark)
+            End SyncLock
+            If since.Contains(text) Then Exit For
+            Thread.Sleep(100)
+        Next
+        Return since
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
