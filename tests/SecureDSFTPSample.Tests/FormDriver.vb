@@ -33,6 +33,7 @@ Public Class FormDriver
 
     ' Selects the row named name and calls the menu handler.
     Public Sub RightClick(ByVal name As String, ByVal handler As String)
+        ' Under Mono a ListView keeps a selection only once its window exists.
         Dim handle As IntPtr = Form.ListViewServer.Handle
         For Each row As ListViewItem In Form.ListViewServer.Items
             row.Selected = (row.Text = name)
@@ -55,6 +56,7 @@ Public Class FormDriver
 
     Private Sub AnswerBox(ByVal sender As Object, ByVal e As EventArgs)
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            ' Mono's message box form holds its text in msgbox_text; other forms have no such field.
             Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If text Is Nothing Then Continue For
             Messages.Add(CStr(text.GetValue(box)))
