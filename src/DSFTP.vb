@@ -145,6 +145,7 @@ Public Class DSFTP
         ' On a nonzero return the list keeps only the ".." row, and strFTPCurDir is left
         ' unchanged.
         If intReturn <> 0 Then
+            Me.ListViewServer.EndUpdate()
             Exit Sub
         End If
 

@@ -9,7 +9,7 @@ Public Class FtpServer
     Public Sub New()
         Dim root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(root)
-        For Each entry As String In {"a.txt=alpha!", "pub/", "readme.txt=read me first", "zeta/", "pub/b.txt=bravo", "pub/docs/", "pub/docs/c.txt=charlie"}
+        For Each entry As String In {"a.txt=alpha!", "pub/", "readme.txt=read me first", "zeta/", "zeta/locked/", "pub/b.txt=bravo", "pub/docs/", "pub/docs/c.txt=charlie"}
             Dim parts As String() = entry.Split("="c)
             Dim full As String = Path.Combine(root, parts(0))
             If parts.Length = 1 Then Directory.CreateDirectory(full) Else File.WriteAllText(full, parts(1))

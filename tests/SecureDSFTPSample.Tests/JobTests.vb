@@ -72,6 +72,13 @@ Public Class JobTests
         ftp.RightClick("pub", "MenuItem2_Click")
         Assert.Equal(PubRows, ftp.Rows())
         Assert.Contains("/pub current working directory", ftp.Form.TextLog.Text)
+        ' A folder that the server lets one enter but not list leaves only "..", and the list paints
+        ' again: Mono's ListView paints nothing while its updating flag is set.
+        ftp.Click("MenuItem3_Click")
+        ftp.RightClick("zeta", "MenuItem2_Click")
+        ftp.RightClick("locked", "MenuItem2_Click")
+        Assert.Equal({".."}, ftp.Rows())
+        Assert.False(CBool(GetType(ListView).GetField("updating", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ftp.Form.ListViewServer)))
     End Sub
 
     <Fact>
