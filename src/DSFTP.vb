@@ -123,7 +123,7 @@ Public Class DSFTP
         ' parser below only reads ls -l lines.
         count = Me.objFTP.DirectoryListingStyle(flag)
         If flag = 0 Then
-            count = Me.objFTP.ExecuteCommand("SITE DIRSTYLE\r\n")
+            count = Me.objFTP.ExecuteCommand("SITE DIRSTYLE" & vbCrLf)
         End If
 
         intReturn = 0

@@ -48,8 +48,9 @@ Public Class DSFTPClass
         Return Result(reply)
     End Function
 
+    ' command is one command line; the CR LF that ends it is sent once.
     Public Function ExecuteCommand(ByVal command As String) As Integer
-        Return Result(client.Execute(command))
+        Return Result(client.Execute(command.TrimEnd(ControlChars.Cr, ControlChars.Lf)))
     End Function
 
     ' listing gets the LIST lines as the server sent them, each ended with CR LF; localFile gets the same text.
