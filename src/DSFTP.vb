@@ -47,6 +47,7 @@ Public Class DSFTP
                 Me.TextLog.SelectionColor = Color.Green
                 Me.TextLog.AppendText("Logout successfully" & vbCrLf)
                 Me.connectFlag = False
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
         End If
@@ -71,11 +72,13 @@ Public Class DSFTP
                 Me.connectFlag = True
             Else
                 MessageBox.Show("Error in login : Error code " & intReturn.ToString)
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
         Catch ex As Exception
             MessageBox.Show("Error  : " & ex.Message)
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
