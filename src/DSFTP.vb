@@ -100,8 +100,8 @@ Public Class DSFTP
         Dim intIcon As Integer = 0
         Dim strLine As String
         Dim intSize As Integer
-        Dim item As String
-        Dim itemAttribute As Object = " "
+        Dim strFileName As String
+        Dim objListing As Object = " "
         Dim intReturn As Integer
         Dim count As Integer
 
@@ -109,16 +109,16 @@ Public Class DSFTP
         Dim holdPoint, holdPoint1, subItems, flag As Integer
 
         Dim strFileType As String
-        Dim strPermission As String
+        Dim strDay As String
         Dim strSize As String
-        Dim strDate As String
-        Dim strFileName As String
+        Dim strMonth As String
+        Dim strTime As String
 
         Dim arrDir As System.Collections.Specialized.StringCollection
-        Dim arrFiles As System.Collections.Specialized.StringCollection
-        Dim arrPermission As System.Collections.Specialized.StringCollection
-        Dim arrSize As System.Collections.Specialized.StringCollection
-        Dim arrDate As System.Collections.Specialized.StringCollection
+        Dim arrMonth As System.Collections.Specialized.StringCollection
+        Dim arrTime As System.Collections.Specialized.StringCollection
+        Dim arrDay As System.Collections.Specialized.StringCollection
+        Dim arrFileType As System.Collections.Specialized.StringCollection
 
         flag = 0
         subItems = 0
@@ -130,7 +130,7 @@ Public Class DSFTP
         End If
 
         intReturn = 0
-        intReturn = Me.objFTP.DirectoryInfo(strDir, "C:\hello123.txt", itemAttribute)
+        intReturn = Me.objFTP.DirectoryInfo(strDir, "C:\hello123.txt", objListing)
 
         Me.TextLog.SelectionColor = Color.Blue
         Me.TextLog.AppendText("Listing file/folder list ....." & vbCrLf)
@@ -153,19 +153,19 @@ Public Class DSFTP
         End If
 
         strFileType = ""
-        strPermission = ""
+        strDay = ""
         strSize = ""
-        strDate = ""
+        strMonth = ""
+        strTime = ""
         strFileName = ""
-        item = ""
 
         ' Assume ls is "ls -l" format.
         arrDir = New System.Collections.Specialized.StringCollection
-        arrFiles = New System.Collections.Specialized.StringCollection
-        arrPermission = New System.Collections.Specialized.StringCollection
-        arrSize = New System.Collections.Specialized.StringCollection
-        arrDate = New System.Collections.Specialized.StringCollection
-        tempLine = Convert.ToString(itemAttribute)
+        arrMonth = New System.Collections.Specialized.StringCollection
+        arrTime = New System.Collections.Specialized.StringCollection
+        arrDay = New System.Collections.Specialized.StringCollection
+        arrFileType = New System.Collections.Specialized.StringCollection
+        tempLine = Convert.ToString(objListing)
         If tempLine <> "" Then
             If tempLine.StartsWith("total") Then
                 tempLine = tempLine.Remove(0, tempLine.IndexOf(vbCrLf) + vbCrLf.Length)
@@ -204,42 +204,41 @@ Public Class DSFTP
 
                 ' Date.
                 holdPoint1 = strLine.IndexOf(" ")
-                strDate = strLine.Substring(0, holdPoint1)
+                strMonth = strLine.Substring(0, holdPoint1)
                 strLine = strLine.Substring(holdPoint1 + 1)
                 strLine = strLine.Trim()
 
                 holdPoint1 = strLine.IndexOf(" ")
-                strPermission = strLine.Substring(0, holdPoint1)
+                strDay = strLine.Substring(0, holdPoint1)
                 strLine = strLine.Substring(holdPoint1 + 1)
                 strLine = strLine.Trim()
 
                 holdPoint1 = strLine.IndexOf(" ")
                 If holdPoint1 = -1 Then
-                    strFileName = strLine
+                    strTime = strLine
                     strLine = ""
                 Else
-                    strFileName = strLine.Substring(0, holdPoint1)
+                    strTime = strLine.Substring(0, holdPoint1)
                     strLine = strLine.Substring(holdPoint1 + 1)
                     strLine = strLine.Trim()
                 End If
 
-                item = strLine
+                strFileName = strLine
 
                 ' Folder rows are held back and added after every file row, so folders always list
                 ' below files. The five collections are filled together and must stay the same
                 ' length, because the loop below reads them by one shared index.
                 If CType(strFileType.Chars(0), String) = "d" Then
-                    arrDir.Add(item)
-                    arrFiles.Add(strDate)
-                    arrSize.Add(strPermission)
-                    arrPermission.Add(strFileName)
-                    arrDate.Add(strFileType)
+                    arrDir.Add(strFileName)
+                    arrMonth.Add(strMonth)
+                    arrDay.Add(strDay)
+                    arrTime.Add(strTime)
+                    arrFileType.Add(strFileType)
                 Else
                     ' Example: "-rw-r--r--   1 user group   1234 Jan 10 12:00 a.txt" gives the row
-                    ' a.txt | 1234 | Jan/10 12:00 | -rw-r--r--. strPermission ends up holding the
-                    ' day and strFileName the time or year. item keeps the whole rest of the line,
-                    ' so names with spaces survive.
-                    Me.ListViewServer.Items.Add(New ListViewItem(New String() {item, strSize, strDate & "/" & strPermission & " " & strFileName, strFileType, Nothing}, intIcon))
+                    ' a.txt | 1234 | Jan/10 12:00 | -rw-r--r--. strTime holds the time or year.
+                    ' strFileName keeps the whole rest of the line, so names with spaces survive.
+                    Me.ListViewServer.Items.Add(New ListViewItem(New String() {strFileName, strSize, strMonth & "/" & strDay & " " & strTime, strFileType, Nothing}, intIcon))
                     subItems = subItems + 1
                 End If
                 tempLine = tempLine.Substring(holdPoint + vbCrLf.Length)
@@ -250,7 +249,7 @@ Public Class DSFTP
             ' Code only reaches this loop when intReturn is 0, so it also serves as the index,
             ' starting at 0.
             While intReturn < arrDir.Count
-                Me.ListViewServer.Items.Add(New ListViewItem(New String() {arrDir(intReturn).ToString, "", arrFiles(intReturn) & "/" & arrSize(intReturn) & " " & arrPermission(intReturn), arrDate(intReturn), Nothing}, intIcon))
+                Me.ListViewServer.Items.Add(New ListViewItem(New String() {arrDir(intReturn).ToString, "", arrMonth(intReturn) & "/" & arrDay(intReturn) & " " & arrTime(intReturn), arrFileType(intReturn), Nothing}, intIcon))
                 subItems = subItems + 1
                 intReturn = intReturn + 1
             End While
