@@ -99,14 +99,12 @@ Public Class DSFTP
 
         Dim intIcon As Integer = 0
         Dim strLine As String
-        Dim intSize As Integer
         Dim strFileName As String
         Dim objListing As Object = " "
         Dim intReturn As Integer
-        Dim count As Integer
 
         Dim tempLine As String
-        Dim holdPoint, holdPoint1, subItems, flag As Integer
+        Dim holdPoint, holdPoint1, flag As Integer
 
         Dim strFileType As String
         Dim strDay As String
@@ -121,15 +119,13 @@ Public Class DSFTP
         Dim arrFileType As System.Collections.Specialized.StringCollection
 
         flag = 0
-        subItems = 0
         ' When the listing style flag comes back 0, SITE DIRSTYLE is sent first, because the
         ' parser below only reads ls -l lines.
-        count = Me.objFTP.DirectoryListingStyle(flag)
+        Me.objFTP.DirectoryListingStyle(flag)
         If flag = 0 Then
-            count = Me.objFTP.ExecuteCommand("SITE DIRSTYLE" & vbCrLf)
+            Me.objFTP.ExecuteCommand("SITE DIRSTYLE" & vbCrLf)
         End If
 
-        intReturn = 0
         intReturn = Me.objFTP.DirectoryInfo(strDir, "C:\hello123.txt", objListing)
 
         Me.TextLog.SelectionColor = Color.Blue
@@ -228,7 +224,7 @@ Public Class DSFTP
                 ' Folder rows are held back and added after every file row, so folders always list
                 ' below files. The five collections are filled together and must stay the same
                 ' length, because the loop below reads them by one shared index.
-                If CType(strFileType.Chars(0), String) = "d" Then
+                If strFileType.Chars(0) = "d"c Then
                     arrDir.Add(strFileName)
                     arrMonth.Add(strMonth)
                     arrDay.Add(strDay)
@@ -239,7 +235,6 @@ Public Class DSFTP
                     ' a.txt | 1234 | Jan/10 12:00 | -rw-r--r--. strTime holds the time or year.
                     ' strFileName keeps the whole rest of the line, so names with spaces survive.
                     Me.ListViewServer.Items.Add(New ListViewItem(New String() {strFileName, strSize, strMonth & "/" & strDay & " " & strTime, strFileType, Nothing}, intIcon))
-                    subItems = subItems + 1
                 End If
                 tempLine = tempLine.Substring(holdPoint + vbCrLf.Length)
                 holdPoint = tempLine.IndexOf(vbCrLf)
@@ -250,7 +245,6 @@ Public Class DSFTP
             ' starting at 0.
             While intReturn < arrDir.Count
                 Me.ListViewServer.Items.Add(New ListViewItem(New String() {arrDir(intReturn).ToString, "", arrMonth(intReturn) & "/" & arrDay(intReturn) & " " & arrTime(intReturn), arrFileType(intReturn), Nothing}, intIcon))
-                subItems = subItems + 1
                 intReturn = intReturn + 1
             End While
         End If
