@@ -332,17 +332,17 @@ Public Class DSFTP
 
     'Go to parent directory
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        Dim intCount As Integer
+        Dim intLastSlash As Integer
         Dim strParentDir As String
 
         strParentDir = Me.strFTPCurDir
         ' Example: "/pub/docs" becomes "/pub", "/pub" becomes "/", and a path with no "/" becomes
         ' "".
-        intCount = strParentDir.LastIndexOf("/")
-        If intCount = 0 Then
+        intLastSlash = strParentDir.LastIndexOf("/")
+        If intLastSlash = 0 Then
             strParentDir = strParentDir.Substring(0, 1)
-        ElseIf intCount <> -1 Then
-            strParentDir = strParentDir.Substring(0, intCount)
+        ElseIf intLastSlash <> -1 Then
+            strParentDir = strParentDir.Substring(0, intLastSlash)
         Else
             strParentDir = ""
         End If
