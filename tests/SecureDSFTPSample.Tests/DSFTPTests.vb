@@ -1,5 +1,5 @@
 <Collection("server")>
-Public Class JobTests
+Public Class DSFTPTests
 
     Private ReadOnly server As FtpServer
     Private ReadOnly ftp As New FormDriver()
