@@ -35,10 +35,14 @@ Public Class DSFTPClass
         End If
     End Sub
 
+    ' 0 with dir set from the server's PWD reply; the reply code when the server refuses it.
     Public Function PresentDirectory(ByRef dir As String) As Integer
-        Dim reply As FtpReply = client.Execute("PWD")
-        If reply.Success Then dir = client.GetWorkingDirectory()
-        Return Result(reply)
+        Try
+            dir = client.GetWorkingDirectory()
+        Catch ex As FtpCommandException
+            Return CInt(ex.CompletionCode)
+        End Try
+        Return 0
     End Function
 
     ' flag is 1 when the server lists in Unix "ls -l" style, else 0.
